@@ -1,0 +1,9 @@
+Public Class FormWait
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+
+    End Sub
+
+End Class
