@@ -98,7 +98,7 @@ Public Class DALSATIXHosting
             srv.folder = CStr(connectionKey.GetValue("folder", ""))
             srv.defaultFolder = CStr(connectionKey.GetValue("defaultFolder", ""))
             srv.type = GetValue(connectionKey, "type", ConnectionType.CUSTOM)
-            srv.authType = GetValue(connectionKey, "authType", If(srv.port = 22, AuthenticationType.SFTP, AuthenticationType.FTP))
+            srv.authType = GetValue(connectionKey, "authType", If(srv.port = 22, AuthenticationType.SFTP, AuthenticationType.NONE))
 
             Dim dateStr As String = CStr(connectionKey.GetValue("creationDate", "0001-01-01"))
             Dim dataParts As String() = dateStr.Split("-"c)
@@ -131,6 +131,27 @@ Public Class DALSATIXHosting
             srv = New DALSATIXHostingServer(m_proj.FTPaddress, m_proj.FTPaddress, m_proj.FTPaddress, m_proj.FTPport, AuthenticationType.NONE, m_proj.FTPuser, m_proj.FTPpassword, m_proj.FTPremotedir, m_proj.FTPremotedir, ConnectionType.CUSTOM, Nothing)
             m_servers.Add(srv)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the FTPCopyDir connection from ftpcopydir.json in the project folder, one
+    ''' "key": "value", pair a line. Without the file, or without a host, nothing is added.
+    ''' </summary>
+    Public Sub LoadFTPCopyDirConnection()
+        Dim Path As String = CType(LMWebCreatorCommon.Context.AppCtx.Kernel, LMHypKernelWrp11.ILMKernel).ScnPath & "ftpcopydir.json"
+        If Not IO.File.Exists(Path) Then Exit Sub
+        Dim lines As New StringArray(IO.File.ReadAllText(Path))
+        Dim Value = Function(tag As String) As String
+                        Dim i As Integer = lines.LocateTag("""" & tag & """")
+                        If i = -1 Then Return ""
+                        Return lines.ParseValue(lines(i))
+                    End Function
+        Dim host As String = Value("host")
+        If host = "" Then Exit Sub
+        Dim port As Integer
+        If Not Integer.TryParse(Value("port"), port) Then port = 21
+        Dim srv As New DALSATIXHostingServer(host, host, host, port, If(port = 22, AuthenticationType.SFTP, AuthenticationType.NONE), Value("username"), Value("password"), Value("remoteFolder"), Value("remoteFolder"), ConnectionType.CUSTOM, Nothing)
+        m_servers.Add(srv)
     End Sub
 
     Public Sub LoadSiteManagerServers()

@@ -229,7 +229,7 @@ Partial Public Class FormMain2
                     End If
                 End If
                 Dim files As New Collection
-                GetLocalFiles(files, txtLocalDir.Text, False)
+                GetLocalBranch(files, txtLocalDir.Text)
                 ' The pickers move to the current time only after a successful upload, so the next
                 ' filtered upload starts from this one.
                 If RemoteUploadFiles(files) = True Then
@@ -438,6 +438,76 @@ Partial Public Class FormMain2
         m_relativeLocalPath = ""
     End Sub
 
+    ''' <summary>
+    ''' Sends the entries into the current remote folder: each folder is created, then each file
+    ''' that passes the date filter is sent on a worker thread while the UI keeps pumping, so the
+    ''' progress panel and its Abort button stay live. Failures go to the transfer log, which can
+    ''' send them again. Returns True once every file was sent.
+    ''' </summary>
+    Private Function RemoteUploadFiles(ByVal colFiles As Collection) As Boolean
+        Dim de As DirEntry
+        Dim nbTotal As Integer = 0
+        Dim nbFiles As Integer = 0
+        Dim totalBytes As Long = 0
+        For Each de In colFiles
+            If de.dType = DirEntryType.DET_FILE And de.sDate >= m_siteUploadDate Then
+                nbTotal += 1
+                totalBytes += de.lSize
+            End If
+        Next
+        If nbTotal = 0 Then
+            MsgBox(m_resman.GetString("SiteUploadNoFiles"), MsgBoxStyle.Information, "")
+            Return False
+        End If
+
+        Dim frmLog As New FormTransferLog(Me)
+        FtpOperationInProgress = True
+        TransferInProgress = True
+        m_pbAllMaximum = totalBytes
+        Try
+            For Each de In colFiles
+                If m_abortBatch Then Return False
+                Dim remoteName As String = Replace(de.filename, "\", "/")
+                Try
+                    If de.dType = DirEntryType.DET_DIRECTORY Then
+                        m_ftpClient.CreateFolder(remoteName)
+                    ElseIf de.sDate >= m_siteUploadDate Then
+                        m_UCProgress.lblFilename.Text = de.filename
+                        m_UCProgress.lblAllFiles.Text = nbFiles & " / " & nbTotal
+                        m_currentFileSize = de.lSize
+                        Dim localName As String = de.fullpath
+                        Dim send As Task = Task.Run(Sub() m_ftpClient.SendFile(localName, remoteName))
+                        Do Until send.IsCompleted
+                            Application.DoEvents()
+                            System.Threading.Thread.Sleep(10)
+                        Loop
+                        send.GetAwaiter().GetResult()
+                        m_totalTransfered += de.lSize
+                        nbFiles += 1
+                    End If
+                Catch ex As Exception
+                    If m_abortBatch Then Return False
+                    frmLog.PushDirEntry(de, ex, TranslateXceedMsg(ex.Message, 0))
+                    If m_ftpClient.CurrentlyConnected = False Then
+                        MsgBoxDisconnected()
+                        Return False
+                    End If
+                End Try
+            Next
+        Finally
+            TransferInProgress = False
+            FtpOperationInProgress = False
+        End Try
+
+        If frmLog.ShowRequired Then
+            frmLog.ShowDialog(Me)
+            If frmLog.RetriesCollection Is Nothing Then Return False
+            Return RemoteUploadFiles(frmLog.RetriesCollection)
+        End If
+        MsgBox(m_resman.GetString("uploadSiteDone") & vbCrLf & m_resman.GetString("SiteUploadNbFiles") & " " & nbFiles, MsgBoxStyle.Information, "")
+        Return True
+    End Function
+
     Private Sub MsgBoxDisconnected()
         ToggleTransferWindow(False)
         MessageBox.Show(Me, m_resman.GetString("ConnectionLost"), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -641,6 +711,7 @@ Partial Public Class FormMain2
             Me.butEditServer.Visible = False
         End If
         Dim connection As DALSATIXHostingServer = ComboBox1.SelectedItem
+        If connection Is Nothing Then Return
         If connection.displayName = m_hosting.m_defaultCon Then ' WebCreator project connection settings
             Me.txtRemoteFolder.Text = m_hosting.m_remoteFolder
         Else
@@ -677,7 +748,7 @@ Partial Public Class FormMain2
     Private Sub butRemoveServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRemoveServer.Click
         Dim connection As DALSATIXHostingServer = Me.ComboBox1.SelectedItem
         If connection Is Nothing Then Return
-        Dim result As DialogResult = MsgBox("Are you sure you want to remove " + Me.ComboBox1.SelectedText + " from the server list?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "Deleting Server Connection")
+        Dim result As DialogResult = MsgBox("Are you sure you want to remove " + Me.ComboBox1.Text + " from the server list?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "Deleting Server Connection")
         If result = Windows.Forms.DialogResult.Yes Then
             Me.ComboBox1.Items.Remove(connection)
             ' After a removal, the first remaining entry is selected.

@@ -34,6 +34,7 @@ Public Class LMUploader
         Dim _formFTP As New FormMain2(ftphosting)
         With _formFTP
             .txtLocalDir.Text = kernel.WebPath
+            .panOffers.Visible = ftpOffer
         End With
 
         ' ScnPath is joined without a separator, so it must already end with one.

@@ -20,3 +20,10 @@ Public Enum DirEntryType
     DET_FILE
     DET_DIRECTORY
 End Enum
+Public Class DirEntry
+    Public filename As String
+    Public fullpath As String
+    Public dType As DirEntryType
+    Public lSize As Long
+    Public sDate As String
+End Class

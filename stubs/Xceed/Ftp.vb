@@ -1,0 +1,275 @@
+' Stand-in for the FTP part of the commercial Xceed FTP/SFTP component (Xceed.Ftp), written over
+' FluentFTP. Only the members GALLETO calls are here.
+Imports System.Diagnostics
+Imports System.Reflection
+Imports System.Security.Cryptography.X509Certificates
+Imports FluentFTP
+
+Namespace Xceed.Ftp
+
+    Public Enum FtpClientState
+        ''' <summary>Before Connect and after Disconnect.</summary>
+        None
+        ''' <summary>Connected and idle.</summary>
+        Connected
+        ''' <summary>A command or a transfer is running.</summary>
+        Busy
+        ''' <summary>Part of the original component's states; this stand-in never enters it.</summary>
+        Disconnected
+    End Enum
+
+    Public Enum RepresentationType
+        Ascii
+        Binary
+    End Enum
+
+    ''' <summary>Both map to the protocols the runtime negotiates by default (SSL 3 is obsolete).</summary>
+    Public Enum AuthenticationMethod
+        TLS1
+        SSL3
+    End Enum
+
+    Public Enum VerificationFlags
+        ''' <summary>Accept any server certificate.</summary>
+        None
+    End Enum
+
+    Public NotInheritable Class Licenser
+        Private Sub New()
+        End Sub
+
+        ''' <summary>This stand-in has no licence keys: every key is refused.</summary>
+        Public Shared WriteOnly Property LicenseKey As String
+            Set(value As String)
+                Throw New ArgumentException("The license key is not valid.")
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>A failed FTP operation. A refusal by the server comes as an FtpReplyException inner exception.</summary>
+    Public Class FtpException
+        Inherits Exception
+
+        Public Sub New(message As String, Optional innerException As Exception = Nothing)
+            MyBase.New(message, innerException)
+        End Sub
+    End Class
+
+    ''' <summary>The server's negative reply, e.g. "550 Create directory operation failed."</summary>
+    Public Class FtpReplyException
+        Inherits Exception
+
+        Public Sub New(message As String, Optional innerException As Exception = Nothing)
+            MyBase.New(message, innerException)
+        End Sub
+    End Class
+
+    Public Class FileTransferStatusEventArgs
+        Inherits EventArgs
+
+        Public Sub New(bytesTransferred As Long, bytesPerSecond As Long)
+            Me.BytesTransferred = bytesTransferred
+            Me.BytesPerSecond = bytesPerSecond
+        End Sub
+
+        ''' <summary>Bytes of the current file sent so far.</summary>
+        Public ReadOnly Property BytesTransferred As Long
+        Public ReadOnly Property BytesPerSecond As Long
+    End Class
+
+    ''' <summary>
+    ''' Connect and Authenticate only record the settings; Login opens the FluentFTP connection
+    ''' (FluentFTP negotiates TLS and logs in within one Connect call).
+    ''' </summary>
+    Public Class FtpClient
+        Private m_client As FluentFTP.FtpClient
+        Private m_host As String
+        Private m_port As Integer
+        Private m_encryption As FtpEncryptionMode
+        Private m_certificate As X509Certificate
+        Private m_state As FtpClientState = FtpClientState.None
+        Private m_abort As Integer
+
+        Public Event FileTransferStatus As EventHandler(Of FileTransferStatusEventArgs)
+
+        Shared Sub New()
+            EnableMonoCloseNotify()
+        End Sub
+
+        Public ReadOnly Property State As FtpClientState
+            Get
+                Return m_state
+            End Get
+        End Property
+
+        ''' <summary>Seconds.</summary>
+        Public Property Timeout As Integer = 120
+        Public Property RepresentationType As RepresentationType = RepresentationType.Binary
+        Public Property PassiveTransfer As Boolean = True
+        ''' <summary>Seconds. Recorded only: this stand-in sends no keep-alive commands.</summary>
+        Public Property KeepAliveInterval As Integer
+
+        Public Sub Connect(host As String, port As Integer)
+            If m_state <> FtpClientState.None Then Throw New FtpException("The client is already connected.")
+            m_host = host
+            m_port = port
+            m_encryption = FtpEncryptionMode.None
+            m_certificate = Nothing
+            m_state = FtpClientState.Connected
+        End Sub
+
+        ''' <summary>Implicit TLS: the connection is encrypted from the start.</summary>
+        Public Sub Connect(host As String, port As Integer, method As AuthenticationMethod, flags As VerificationFlags, certificate As X509Certificate)
+            Connect(host, port)
+            m_encryption = FtpEncryptionMode.Implicit
+            m_certificate = certificate
+        End Sub
+
+        ''' <summary>Explicit TLS (AUTH TLS), between Connect and Login.</summary>
+        Public Sub Authenticate(method As AuthenticationMethod, flags As VerificationFlags, certificate As X509Certificate)
+            If m_state <> FtpClientState.Connected OrElse m_client IsNot Nothing Then
+                Throw New FtpException("Authenticate must come after Connect and before Login.")
+            End If
+            m_encryption = FtpEncryptionMode.Explicit
+            m_certificate = certificate
+        End Sub
+
+        Public Sub Login(user As String, password As String)
+            Run("Login", Sub()
+                             If m_client IsNot Nothing Then m_client.Dispose()
+                             m_client = New FluentFTP.FtpClient(m_host, user, password, m_port)
+                             Dim config = m_client.Config
+                             config.EncryptionMode = m_encryption
+                             config.ValidateAnyCertificate = True
+                             If m_certificate IsNot Nothing Then config.ClientCertificates.Add(m_certificate)
+                             config.DataConnectionType = If(PassiveTransfer, FtpDataConnectionType.AutoPassive, FtpDataConnectionType.AutoActive)
+                             config.ConnectTimeout = Timeout * 1000
+                             config.ReadTimeout = Timeout * 1000
+                             config.DataConnectionConnectTimeout = Timeout * 1000
+                             config.DataConnectionReadTimeout = Timeout * 1000
+                             m_client.Connect()
+                         End Sub)
+        End Sub
+
+        Public Sub ChangeCurrentFolder(folder As String)
+            Command("CWD " & folder)
+        End Sub
+
+        ''' <summary>Fails when the folder exists already.</summary>
+        Public Sub CreateFolder(folder As String)
+            Command("MKD " & folder)
+        End Sub
+
+        Public Sub DeleteFile(remotePath As String)
+            Command("DELE " & remotePath)
+        End Sub
+
+        ''' <summary>Raises FileTransferStatus after each chunk. Abort stops it between chunks.</summary>
+        Public Sub SendFile(localPath As String, remotePath As String, append As Boolean)
+            RequireLogin()
+            Run("Sending " & remotePath, Sub() Upload(localPath, remotePath, append))
+        End Sub
+
+        ''' <summary>
+        ''' Stops a running SendFile (from any thread) between two chunks; the connection stays
+        ''' usable. Does nothing when no operation runs.
+        ''' </summary>
+        Public Sub Abort()
+            If m_state = FtpClientState.Busy Then Interlocked.Exchange(m_abort, 1)
+        End Sub
+
+        Public Sub Disconnect()
+            If m_state = FtpClientState.Busy Then Throw New FtpException("An operation is in progress.")
+            Dim client = m_client
+            m_client = Nothing
+            m_state = FtpClientState.None
+            If client Is Nothing Then Return
+            Try
+                client.Disconnect()
+            Catch ex As Exception
+                Throw New FtpException("Disconnect failed: " & ex.Message, ex)
+            Finally
+                client.Dispose()
+            End Try
+        End Sub
+
+        Private Sub Upload(localPath As String, remotePath As String, append As Boolean)
+            Dim type = If(RepresentationType = RepresentationType.Ascii, FtpDataType.ASCII, FtpDataType.Binary)
+            Using input = File.OpenRead(localPath)
+                Dim output = If(append, m_client.OpenAppend(remotePath, type, False), m_client.OpenWrite(remotePath, type, False))
+                Dim aborted = False
+                Dim sent As Long = 0
+                Dim watch = Stopwatch.StartNew()
+                Try
+                    Dim buffer(65535) As Byte
+                    Do
+                        If Volatile.Read(m_abort) <> 0 Then
+                            aborted = True
+                            Exit Do
+                        End If
+                        Dim count = input.Read(buffer, 0, buffer.Length)
+                        If count = 0 Then Exit Do
+                        output.Write(buffer, 0, count)
+                        sent += count
+                        Dim seconds = Math.Max(watch.Elapsed.TotalSeconds, 0.001)
+                        RaiseEvent FileTransferStatus(Me, New FileTransferStatusEventArgs(sent, CLng(sent / seconds)))
+                    Loop
+                Finally
+                    output.Dispose()
+                End Try
+                Dim reply = m_client.GetReply()
+                If aborted Then Throw New FtpException("The transfer of " & remotePath & " was aborted.")
+                If Not reply.Success Then Throw ReplyError("Sending " & remotePath, reply)
+            End Using
+        End Sub
+
+        Private Sub Command(text As String)
+            RequireLogin()
+            Run(text, Sub()
+                          Dim reply = m_client.Execute(text)
+                          If Not reply.Success Then Throw ReplyError(text, reply)
+                      End Sub)
+        End Sub
+
+        Private Sub RequireLogin()
+            If m_client Is Nothing Then Throw New FtpException("The client is not logged in.")
+        End Sub
+
+        ''' <summary>Runs one operation in the Busy state and turns library errors into FtpException.</summary>
+        Private Sub Run(what As String, action As Action)
+            If m_state <> FtpClientState.Connected Then Throw New FtpException(what & ": the client is not connected or is busy.")
+            m_state = FtpClientState.Busy
+            Try
+                action()
+            Catch ex As FtpException
+                Throw
+            Catch ex As FluentFTP.Exceptions.FtpCommandException
+                Throw New FtpException(what & " failed.", New FtpReplyException(ex.Message, ex))
+            Catch ex As Exception
+                Throw New FtpException(what & " failed: " & ex.Message, ex)
+            Finally
+                Interlocked.Exchange(m_abort, 0)
+                m_state = FtpClientState.Connected
+            End Try
+        End Sub
+
+        Private Shared Function ReplyError(what As String, reply As FtpReply) As FtpException
+            Return New FtpException(what & " failed.", New FtpReplyException(reply.Code & " " & reply.Message))
+        End Function
+
+        ''' <summary>
+        ''' Mono's SslStream sends no TLS close_notify unless this internal setting is on; without it
+        ''' vsftpd answers every FTPS upload with 426.
+        ''' </summary>
+        Private Shared Sub EnableMonoCloseNotify()
+            If Type.GetType("Mono.Runtime") Is Nothing Then Return
+            Dim settingsType = Type.GetType("Mono.Security.Interface.MonoTlsSettings, Mono.Security, Version=4.0.0.0, Culture=neutral, PublicKeyToken=0738eb9f132ed756")
+            If settingsType Is Nothing Then Return
+            Dim all = BindingFlags.Public Or BindingFlags.NonPublic
+            Dim settings = settingsType.GetProperty("DefaultSettings", all Or BindingFlags.Static)?.GetValue(Nothing)
+            Dim closeNotify = settingsType.GetProperty("SendCloseNotify", all Or BindingFlags.Instance)
+            If settings IsNot Nothing AndAlso closeNotify IsNot Nothing Then closeNotify.SetValue(settings, True)
+        End Sub
+    End Class
+
+End Namespace
