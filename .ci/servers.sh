@@ -98,10 +98,10 @@ Subsystem sftp internal-sftp
 CONF
 
     for port in "$FTP_PORT" "$FTPS_PORT"; do
-        setsid /usr/sbin/vsftpd "$STATE/vsftpd-$port.conf" </dev/null >>"$STATE/vsftpd-$port.out" 2>&1 &
+        setsid /usr/sbin/vsftpd "$STATE/vsftpd-$port.conf" </dev/null >>"$STATE/vsftpd-$port.out" 2>&1 9>&- &
         echo $! > "$STATE/vsftpd-$port.pid"
     done
-    setsid /usr/sbin/sshd -D -f "$STATE/sshd.conf" -E "$STATE/sshd.log" </dev/null &
+    setsid /usr/sbin/sshd -D -f "$STATE/sshd.conf" -E "$STATE/sshd.log" </dev/null 9>&- &
     echo $! > "$STATE/sshd.pid"
 
     wait_port "$FTP_PORT"; wait_port "$FTPS_PORT"; wait_port "$SFTP_PORT"
@@ -118,6 +118,8 @@ ENV
     echo "servers.sh: FTP $FTP_PORT, FTPS (implicit) $FTPS_PORT, SFTP $SFTP_PORT on $HOST; settings in $STATE/env"
 }
 
+mkdir -p "$STATE"
+exec 9>"$STATE/servers.lock"; flock 9   # one start/stop at a time
 case "${1:-}" in
     start) start_servers ;;
     stop) stop_servers ;;

@@ -17,10 +17,11 @@ Module Program
         End If
         LMWebCreatorCommon.Context.AppCtx.Kernel = kernel
 
-        Dim parent As New Form() ' creating it installs the UI thread's synchronization context
+        ' UploadSite runs on this UI thread, its awaits coming back to it through the message loop.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Threading.SynchronizationContext.Current.Post(Async Sub(state)
                                                            Try
-                                                               Await New LMUploader().UploadSite(parent, kernel, project, True)
+                                                               Await New LMUploader().UploadSite(Nothing, kernel, project, True)
                                                            Catch ex As Exception
                                                                Console.Error.WriteLine(ex)
                                                            End Try

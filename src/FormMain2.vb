@@ -289,7 +289,7 @@ Partial Public Class FormMain2
                 If part = "" Then
                     result = result & "/"
                 Else
-                    result = result & part
+                    result = result & If(result = "" Or result.EndsWith("/"), "", "/") & part
                 End If
             Next
         End If
@@ -341,9 +341,8 @@ Partial Public Class FormMain2
                     If bShow Then
                         MsgBox(m_resman.GetString("RemoteDirMustExist"), MsgBoxStyle.Exclamation, "")
                         Disconnect()
+                        Return False
                     End If
-
-                    Return False
                 End Try
             End If
 
@@ -501,6 +500,8 @@ Partial Public Class FormMain2
 
         If frmLog.ShowRequired Then
             frmLog.ShowDialog(Me)
+            ' The log ends its dialog by hiding itself, which leaves its owner disabled under Mono.
+            Me.Enabled = True
             If frmLog.RetriesCollection Is Nothing Then Return False
             Return RemoteUploadFiles(frmLog.RetriesCollection)
         End If

@@ -21,6 +21,7 @@ Public MustInherit Class UiTest
     Private ReadOnly m_steps As New Queue(Of Func(Of Action))
     Private m_lastStep As DateTime
     Private m_missed As String
+    Private ReadOnly m_seenActive As New HashSet(Of Form)
     Private WithEvents m_timer As New Timer With {.Interval = 50}
 
     <SetUp>
@@ -39,6 +40,7 @@ Public MustInherit Class UiTest
         Messages.Clear()
         LicenceWarnings = 0
         m_steps.Clear()
+        m_seenActive.Clear()
     End Sub
 
     Protected Shared Function NewFolder() As String
@@ -77,6 +79,8 @@ Public MustInherit Class UiTest
     Protected Sub OnForm(Of T As Form)(act As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing)
         m_steps.Enqueue(Function() As Action
                             Dim f As T = TryCast(Form.ActiveForm, T)
+                            ' The window manager may leave no window active once a message box is gone.
+                            If Form.ActiveForm Is Nothing Then f = m_seenActive.OfType(Of T)().LastOrDefault(Function(x) x.Enabled)
                             If f Is Nothing OrElse Not f.Visible OrElse (ready IsNot Nothing AndAlso Not ready(f)) Then Return Nothing
                             Return Sub() f.BeginInvoke(New Action(Sub() act(f)))
                         End Function)
@@ -107,6 +111,7 @@ Public MustInherit Class UiTest
             warning.Controls.OfType(Of Button)().First().PerformClick()
             Return
         End If
+        If Form.ActiveForm IsNot Nothing Then m_seenActive.Add(Form.ActiveForm)
         If m_steps.Count = 0 Then Return
         Dim act As Action = m_steps.Peek()()
         If act IsNot Nothing Then
@@ -115,10 +120,12 @@ Public MustInherit Class UiTest
             act()
         ElseIf (DateTime.Now - m_lastStep).TotalSeconds > 60 Then
             ' A window never came: close every window so that the test ends and fails.
-            m_missed = "active: " & If(Form.ActiveForm Is Nothing, "none", Form.ActiveForm.Name) & ", open: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name))
+            m_missed = Messages.Count & " messages; active: " & If(Form.ActiveForm Is Nothing, "none", Form.ActiveForm.Name) & ", open: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.Name))
             m_steps.Clear()
             m_steps.Enqueue(Function() Nothing)
+            m_lastStep = DateTime.Now
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                f.Enabled = True
                 f.Close()
             Next
         End If
