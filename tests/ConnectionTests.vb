@@ -75,37 +75,21 @@ Public Class ConnectionTests
         SaveConnections("", "", Server("alpha"))
         Dim ports As String = "", selected As String = ""
         OnForm(Of FormMain2)(Sub(f) f.butNewServer.PerformClick(), HasItems)
-        OnForm(Of FormConnection)(Sub(f)
-                                      f.ComboBox1.SelectedIndex = 2
-                                      f.ButOK.PerformClick()
-                                  End Sub)
-        Answer()
-        OnForm(Of FormConnection)(Sub(f)
-                                      f.txtDisplayName.Text = "ALPHA"
-                                      f.ButOK.PerformClick()
-                                  End Sub)
-        Answer()
-        OnForm(Of FormConnection)(Sub(f)
-                                      f.txtDisplayName.Text = "gamma"
-                                      f.ComboBox1.SelectedIndex = 0
-                                      f.ButOK.PerformClick()
-                                  End Sub)
-        Answer()
-        OnForm(Of FormConnection)(Sub(f)
-                                      f.ComboBox1.SelectedIndex = 2
-                                      f.ButOK.PerformClick()
-                                  End Sub)
-        Answer()
-        OnForm(Of FormConnection)(Sub(f)
-                                      f.txtDomain.Text = "gamma.org"
-                                      f.ButOK.PerformClick()
-                                  End Sub)
-        Answer()
-        OnForm(Of FormConnection)(Sub(f)
-                                      f.txtHost.Text = "ftp.gamma.org"
-                                      f.ButOK.PerformClick()
-                                  End Sub)
-        Answer()
+        ' Each change is followed by OK, which refuses the entry with the next check's message.
+        Dim changes As Action(Of FormConnection)() = {
+            Sub(f) f.ComboBox1.SelectedIndex = 2, Sub(f) f.txtDisplayName.Text = "ALPHA",
+            Sub(f)
+                f.txtDisplayName.Text = "gamma"
+                f.ComboBox1.SelectedIndex = 0
+            End Sub,
+            Sub(f) f.ComboBox1.SelectedIndex = 2, Sub(f) f.txtDomain.Text = "gamma.org", Sub(f) f.txtHost.Text = "ftp.gamma.org"}
+        For Each change As Action(Of FormConnection) In changes
+            OnForm(Of FormConnection)(Sub(f)
+                                          change(f)
+                                          f.ButOK.PerformClick()
+                                      End Sub)
+            Answer()
+        Next
         OnForm(Of FormConnection)(Sub(f)
                                       f.txtUsername.Text = "bob"
                                       f.txtPassword.Text = "pw"
@@ -152,6 +136,7 @@ Public Class ConnectionTests
                              End Sub)
         OnForm(Of FormConnection)(Sub(f)
                                       f.txtDisplayName.Text = "zulu"
+                                      f.ComboBox1.SelectedIndex = 1
                                       f.ButOK.PerformClick()
                                   End Sub)
         OnForm(Of FormMain2)(Sub(f)
@@ -162,6 +147,10 @@ Public Class ConnectionTests
         Assert.That(defaultFolder, [Is].EqualTo("public_html"))
         Assert.That(shownFolder, [Is].EqualTo("www/new"))
         Assert.That(order, [Is].EqualTo("beta,zulu|zulu"))
+        Dim hosting As New DALSATIXHosting(Project)
+        hosting.Load()
+        Dim zulu As DALSATIXHostingServer = hosting.m_servers.Cast(Of DALSATIXHostingServer).Single(Function(s) s.displayName = "zulu")
+        Assert.That({zulu.type.ToString(), zulu.authType.ToString(), CStr(zulu.port)}, [Is].EqualTo({"LMSOFTHOSTING", "SFTP", "22"}))
     End Sub
 
     <Test>

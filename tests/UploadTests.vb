@@ -111,6 +111,29 @@ Public Class UploadTests
     End Sub
 
     <Test>
+    Public Sub RetryAllSendsTheFailuresAgainAndCloseGivesUp()
+        WriteSite("locked.txt")
+        File.WriteAllText(Path.Combine(Remote, "locked.txt"), "old")
+        Shell("chmod 444 " & Path.Combine(Remote, "locked.txt"))
+        SaveConnections("loopback", m_remote, TestServer("loopback", AuthenticationType.NONE, m_remote))
+        Dim logs As Integer = 0
+        OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
+        OnForm(Of FormTransferLog)(Sub(f)
+                                       logs += 1
+                                       f.butRetryAll.PerformClick()
+                                   End Sub)
+        OnForm(Of FormTransferLog)(Sub(f)
+                                       logs += f.lvwLog.Items.Count
+                                       f.butClose.PerformClick()
+                                   End Sub)
+        OnForm(Of FormMain2)(Sub(f) f.ButQuit.PerformClick(), Function(f) f.ButQuit.Enabled)
+        UploadSite()
+        Assert.That(logs, [Is].EqualTo(2))
+        Assert.That(Messages, [Is].Empty)
+        Assert.That(File.ReadAllText(Path.Combine(Remote, "locked.txt")), [Is].EqualTo("old"))
+    End Sub
+
+    <Test>
     Public Sub AbortStopsBeforeTheNextFile()
         Using big As New FileStream(Path.Combine(SiteDir, "big.bin"), FileMode.Create)
             big.SetLength(512L * 1024 * 1024)
