@@ -18,6 +18,11 @@ Public Class UploadTests
         Shell("chmod 777 " & Path.Combine(ServerRoot, m_remote))
     End Sub
 
+    <TearDown>
+    Public Sub RemoveRemoteFolder()
+        Directory.Delete(Remote, True)
+    End Sub
+
     Private Shared Sub Shell(command As String)
         Dim p As Process = Process.Start(New ProcessStartInfo("sh", "-c """ & command & """") With {.UseShellExecute = False})
         p.WaitForExit()
@@ -136,7 +141,7 @@ Public Class UploadTests
     <Test>
     Public Sub AbortStopsBeforeTheNextFile()
         Using big As New FileStream(Path.Combine(SiteDir, "big.bin"), FileMode.Create)
-            big.SetLength(512L * 1024 * 1024)
+            big.SetLength(1024L * 1024 * 1024)
         End Using
         WriteSite("later/small.txt")
         SaveConnections("loopback", m_remote, TestServer("loopback", AuthenticationType.NONE, m_remote))
@@ -147,7 +152,7 @@ Public Class UploadTests
         UploadSite()
         Assert.That(Messages.Single(), [Is].EqualTo(strings.AbortConfirm))
         Assert.That(File.Exists(Path.Combine(Remote, "later", "small.txt")), [Is].False)
-        Assert.That(New FileInfo(Path.Combine(Remote, "big.bin")).Length, [Is].LessThan(512L * 1024 * 1024))
+        Assert.That(New FileInfo(Path.Combine(Remote, "big.bin")).Length, [Is].LessThan(1024L * 1024 * 1024))
     End Sub
 
     <Test>
