@@ -34,8 +34,8 @@ Namespace Xceed.Ftp
         None
     End Enum
 
-    Public NotInheritable Class Licenser
-        Private Sub New()
+    Public Class Licenser
+        Protected Sub New()
         End Sub
 
         ''' <summary>This stand-in has no licence keys: every key is refused.</summary>

@@ -31,16 +31,9 @@ End Namespace
 
 Namespace Xceed.SSH.Client
 
+    ''' <summary>The same refusal as Xceed.Ftp.Licenser: every key is refused.</summary>
     Public NotInheritable Class Licenser
-        Private Sub New()
-        End Sub
-
-        ''' <summary>This stand-in has no licence keys: every key is refused.</summary>
-        Public Shared WriteOnly Property LicenseKey As String
-            Set(value As String)
-                Throw New ArgumentException("The license key is not valid.")
-            End Set
-        End Property
+        Inherits Xceed.Ftp.Licenser
     End Class
 
     ''' <summary>
