@@ -2,7 +2,8 @@
 # Test servers for GALLETO's transfer code, on 127.0.0.1 only (run as root, no systemd needed):
 #   vsftpd: plain FTP + explicit TLS (AUTH TLS), and implicit TLS; OpenSSH sshd for SFTP.
 # Usage: bash .ci/servers.sh start|stop
-# start (re)starts them and writes $STATE/env, to be sourced by the tests.
+# start (re)starts them and writes $STATE/env, to be sourced by the tests; $STATE/<server>.pid
+# holds each listener's pid.
 set -euo pipefail
 
 STATE=/tmp/galleto-servers
@@ -114,6 +115,7 @@ export GALLETO_TEST_SFTP_PORT=$SFTP_PORT
 export GALLETO_TEST_USER=$TEST_USER
 export GALLETO_TEST_PASSWORD=$TEST_PASSWORD
 export GALLETO_TEST_ROOT=$root
+export GALLETO_TEST_SERVERS=$STATE
 ENV
     echo "servers.sh: FTP $FTP_PORT, FTPS (implicit) $FTPS_PORT, SFTP $SFTP_PORT on $HOST; settings in $STATE/env"
 }

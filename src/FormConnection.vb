@@ -69,7 +69,6 @@ Partial Public Class FormConnection
         End If
 
         txtUsername.Text = m_server.username
-        txtPort.Text = m_server.port.ToString
 
         lblDomainWS.Text = m_server.domain
 
@@ -83,8 +82,6 @@ Partial Public Class FormConnection
             Case ConnectionType.CUSTOM
                 ComboBox1.SelectedIndex = CbSelectedIndex_CUSTOM
         End Select
-        ' Changing cbAuthType here raises its SelectedIndexChanged, which can overwrite the port
-        ' loaded into txtPort above.
         Select Case m_server.authType
             Case AuthenticationType.NONE
                 cbAuthType.SelectedIndex = 0
@@ -99,6 +96,7 @@ Partial Public Class FormConnection
             Case AuthenticationType.SFTP
                 cbAuthType.SelectedIndex = 5
         End Select
+        txtPort.Text = m_server.port.ToString
 
         ' Year 1 is the year of an unset Date, so this branch means no plan has been bought and no
         ' expiry can be shown.

@@ -493,6 +493,7 @@ Partial Public Class FormMain2
                     End If
                 End Try
             Next
+            If m_abortBatch Then Return False
         Finally
             TransferInProgress = False
             FtpOperationInProgress = False

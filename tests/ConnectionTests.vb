@@ -120,7 +120,7 @@ Public Class ConnectionTests
 
     <Test>
     Public Sub EditingResortsTheEntryAndTheDefaultConnectionsFolder()
-        SaveConnections("beta", "www/beta", Server("alpha"), Server("beta"))
+        SaveConnections("beta", "www/beta", Server("alpha"), Server("beta", auth:=AuthenticationType.TLS_EXPLICIT, port:=2121))
         Dim defaultFolder As String = "", shownFolder As String = "", order As String = ""
         OnForm(Of FormMain2)(Sub(f) f.butEditServer.PerformClick(), HasItems)
         OnForm(Of FormConnection)(Sub(f)
@@ -149,8 +149,8 @@ Public Class ConnectionTests
         Assert.That(order, [Is].EqualTo("beta,zulu|zulu"))
         Dim hosting As New DALSATIXHosting(Project)
         hosting.Load()
-        Dim zulu As DALSATIXHostingServer = hosting.m_servers.Cast(Of DALSATIXHostingServer).Single(Function(s) s.displayName = "zulu")
-        Assert.That({zulu.type.ToString(), zulu.authType.ToString(), CStr(zulu.port)}, [Is].EqualTo({"LMSOFTHOSTING", "SFTP", "22"}))
+        Assert.That(hosting.m_servers.Cast(Of DALSATIXHostingServer).OrderBy(Function(s) s.displayName).Select(Function(s) String.Join(" ", s.displayName, s.type, s.authType, s.port)),
+                    [Is].EqualTo({"beta CUSTOM TLS_EXPLICIT 2121", "zulu LMSOFTHOSTING SFTP 22"}))
     End Sub
 
     <Test>

@@ -156,6 +156,52 @@ Public Class UploadTests
     End Sub
 
     <Test>
+    Public Sub AbortingTheLastFileOverSftpEndsWithoutTheCompletionMessage()
+        WriteSite("first.txt", "last/big.bin")
+        Using big As New FileStream(Path.Combine(SiteDir, "last", "big.bin"), FileMode.Open)
+            big.SetLength(300L * 1024 * 1024)
+        End Using
+        SaveConnections("loopback", m_remote, TestServer("loopback", AuthenticationType.SFTP, m_remote))
+        OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
+        OnForm(Of FormMain2)(Sub(f) f.Controls.OfType(Of UCProgress).Single().butAbort.PerformClick(), Function(f) f.Controls.OfType(Of UCProgress).Single().lblFilename.Text.EndsWith("big.bin"))
+        Answer("Yes")
+        OnForm(Of FormMain2)(Sub(f) f.ButQuit.PerformClick(), Function(f) f.ButQuit.Enabled)
+        UploadSite()
+        Assert.That(Messages.Single(), [Is].EqualTo(strings.AbortConfirm))
+    End Sub
+
+    ''' <summary>The server's sessions are killed while the first file is sent; its listener stays.</summary>
+    <TestCase(AuthenticationType.NONE, "vsftpd-")>
+    <TestCase(AuthenticationType.SFTP, "sshd")>
+    Public Sub ALostConnectionStopsTheUploadAndTheNextUploadConnectsAgain(auth As AuthenticationType, listener As String)
+        WriteSite("big.bin", "later/small.txt")
+        Dim big As String = Path.Combine(SiteDir, "big.bin")
+        Using stream As New FileStream(big, FileMode.Open)
+            stream.SetLength(2048L * 1024 * 1024)
+        End Using
+        If auth = AuthenticationType.NONE Then listener &= Environment.GetEnvironmentVariable("GALLETO_TEST_FTP_PORT")
+        Dim pidFile As String = Path.Combine(Environment.GetEnvironmentVariable("GALLETO_TEST_SERVERS"), listener & ".pid")
+        Dim sentBefore As Boolean = True
+        SaveConnections("loopback", m_remote, TestServer("loopback", auth, m_remote))
+        OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
+        OnForm(Of FormMain2)(Sub(f) Shell("k() { local c; for c in $(pgrep -P $1); do k $c; kill -9 $c; done; }; k $(cat " & pidFile & ")"),
+                             Function(f) File.Exists(Path.Combine(Remote, "big.bin")) AndAlso New FileInfo(Path.Combine(Remote, "big.bin")).Length > 0)
+        Answer()
+        OnForm(Of FormMain2)(Sub(f)
+                                 sentBefore = File.Exists(Path.Combine(Remote, "later", "small.txt"))
+                                 File.Delete(big)
+                                 If Directory.Exists(Path.Combine(Remote, "later")) Then Directory.Delete(Path.Combine(Remote, "later"), True)
+                                 f.ButUpload.PerformClick()
+                             End Sub, Function(f) f.ButQuit.Enabled)
+        Answer()
+        OnForm(Of FormMain2)(Sub(f) f.ButQuit.PerformClick(), Function(f) f.ButQuit.Enabled)
+        UploadSite()
+        Assert.That(sentBefore, [Is].False)
+        Assert.That(Messages, [Is].EqualTo({strings.ConnectionLost, strings.ResourceManager.GetString("uploadSiteDone") & vbCrLf & strings.ResourceManager.GetString("SiteUploadNbFiles") & " 1"}))
+        Assert.That(File.ReadAllText(Path.Combine(Remote, "later", "small.txt")), [Is].EqualTo("content of later/small.txt"))
+    End Sub
+
+    <Test>
     Public Sub ChecksBeforeSendingAndTheRemoteFolder()
         WriteSite("index.html")
         Directory.CreateDirectory(Path.Combine(Remote, "www"))

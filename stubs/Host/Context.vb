@@ -1,5 +1,6 @@
-' Stand-in for the host program's library LMWebCreatorCommon: the host's context. Serial number,
-' activation key and mobile mode come from the host's settings, here the environment variables
+' Stand-in for the host program's libraries LMWebCreatorCommon (the host's context) and
+' LMObjectsFactoryCommon (the maker's web addresses, at the end). Serial number, activation key
+' and mobile mode come from the host's settings, here the environment variables
 ' LMWC_SERIAL_NUMBER, LMWC_ACTIVATION_KEY and LMWC_MOBILE (README); none is made up.
 Namespace LMWebCreatorCommon.Context
     Public Class CoreCtx

@@ -1,5 +1,5 @@
-' Stand-in for the file-system part of the commercial Xceed FTP/SFTP component (Xceed.FileSystem),
-' written over SSH.NET (the SFTP side is in Sftp.vb). Only the members GALLETO calls are here.
+' Stand-in for the file-system part of the commercial Xceed FTP/SFTP component (Xceed.FileSystem):
+' local files through System.IO; the SFTP side is in Sftp.vb. Only the members GALLETO calls are here.
 
 Namespace Xceed.FileSystem
 
@@ -8,40 +8,24 @@ Namespace Xceed.FileSystem
     End Class
 
     Public MustInherit Class AbstractFile
-        ''' <summary>Copies this file's bytes to destination, raising events.ByteProgression as they go.</summary>
-        Public Sub CopyTo(events As FileSystemEvents, userData As Object, destination As AbstractFile, overwrite As Boolean)
-            Using source = OpenRead()
-                destination.Write(source, events, overwrite)
-            End Using
-        End Sub
-
         Public MustOverride Sub Delete()
-
-        Friend MustOverride Function OpenRead() As Stream
 
         Friend MustOverride Sub Write(source As Stream, events As FileSystemEvents, overwrite As Boolean)
     End Class
 
-    ''' <summary>A local file. It can be the source of a copy (e.g. an upload to an SFTP file).</summary>
+    ''' <summary>A local file, the source of a copy (e.g. an upload to an SFTP file).</summary>
     Public Class DiskFile
-        Inherits AbstractFile
-
         Private ReadOnly m_path As String
 
         Public Sub New(localPath As String)
             m_path = localPath
         End Sub
 
-        Public Overrides Sub Delete()
-            File.Delete(m_path)
-        End Sub
-
-        Friend Overrides Function OpenRead() As Stream
-            Return File.OpenRead(m_path)
-        End Function
-
-        Friend Overrides Sub Write(source As Stream, events As FileSystemEvents, overwrite As Boolean)
-            Throw New NotSupportedException("This stand-in copies only from local files to remote ones.")
+        ''' <summary>Copies this file's bytes to destination, raising events.ByteProgression as they go.</summary>
+        Public Sub CopyTo(events As FileSystemEvents, userData As Object, destination As AbstractFile, overwrite As Boolean)
+            Using source = File.OpenRead(m_path)
+                destination.Write(source, events, overwrite)
+            End Using
         End Sub
     End Class
 

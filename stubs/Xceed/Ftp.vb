@@ -1,6 +1,8 @@
 ' Stand-in for the FTP part of the commercial Xceed FTP/SFTP component (Xceed.Ftp), written over
 ' FluentFTP. Only the members GALLETO calls are here.
 Imports System.Diagnostics
+Imports System.Linq
+Imports System.Net.NetworkInformation
 Imports System.Reflection
 Imports System.Security.Cryptography.X509Certificates
 Imports FluentFTP
@@ -19,7 +21,6 @@ Namespace Xceed.Ftp
     End Enum
 
     Public Enum RepresentationType
-        Ascii
         Binary
     End Enum
 
@@ -86,7 +87,6 @@ Namespace Xceed.Ftp
         Private m_host As String
         Private m_port As Integer
         Private m_encryption As FtpEncryptionMode
-        Private m_certificate As X509Certificate
         Private m_state As FtpClientState = FtpClientState.None
         Private m_abort As Integer
 
@@ -104,6 +104,7 @@ Namespace Xceed.Ftp
 
         ''' <summary>Seconds.</summary>
         Public Property Timeout As Integer = 120
+        ''' <summary>Recorded only: every transfer is binary.</summary>
         Public Property RepresentationType As RepresentationType = RepresentationType.Binary
         Public Property PassiveTransfer As Boolean = True
         ''' <summary>Seconds. Recorded only: this stand-in sends no keep-alive commands.</summary>
@@ -114,24 +115,21 @@ Namespace Xceed.Ftp
             m_host = host
             m_port = port
             m_encryption = FtpEncryptionMode.None
-            m_certificate = Nothing
             m_state = FtpClientState.Connected
         End Sub
 
-        ''' <summary>Implicit TLS: the connection is encrypted from the start.</summary>
+        ''' <summary>Implicit TLS: the connection is encrypted from the start. GALLETO sends no client certificate.</summary>
         Public Sub Connect(host As String, port As Integer, method As AuthenticationMethod, flags As VerificationFlags, certificate As X509Certificate)
             Connect(host, port)
             m_encryption = FtpEncryptionMode.Implicit
-            m_certificate = certificate
         End Sub
 
-        ''' <summary>Explicit TLS (AUTH TLS), between Connect and Login.</summary>
+        ''' <summary>Explicit TLS (AUTH TLS), between Connect and Login. GALLETO sends no client certificate.</summary>
         Public Sub Authenticate(method As AuthenticationMethod, flags As VerificationFlags, certificate As X509Certificate)
             If m_state <> FtpClientState.Connected OrElse m_client IsNot Nothing Then
                 Throw New FtpException("Authenticate must come after Connect and before Login.")
             End If
             m_encryption = FtpEncryptionMode.Explicit
-            m_certificate = certificate
         End Sub
 
         Public Sub Login(user As String, password As String)
@@ -141,7 +139,6 @@ Namespace Xceed.Ftp
                              Dim config = m_client.Config
                              config.EncryptionMode = m_encryption
                              config.ValidateAnyCertificate = True
-                             If m_certificate IsNot Nothing Then config.ClientCertificates.Add(m_certificate)
                              config.DataConnectionType = If(PassiveTransfer, FtpDataConnectionType.AutoPassive, FtpDataConnectionType.AutoActive)
                              config.ConnectTimeout = Timeout * 1000
                              config.ReadTimeout = Timeout * 1000
@@ -164,10 +161,13 @@ Namespace Xceed.Ftp
             Command("DELE " & remotePath)
         End Sub
 
-        ''' <summary>Raises FileTransferStatus after each chunk. Abort stops it between chunks.</summary>
+        ''' <summary>
+        ''' Replaces remotePath (GALLETO never appends). Raises FileTransferStatus after each chunk.
+        ''' Abort stops it between chunks.
+        ''' </summary>
         Public Sub SendFile(localPath As String, remotePath As String, append As Boolean)
             RequireLogin()
-            Run("Sending " & remotePath, Sub() Upload(localPath, remotePath, append))
+            Run("Sending " & remotePath, Sub() Upload(localPath, remotePath))
         End Sub
 
         ''' <summary>
@@ -193,10 +193,9 @@ Namespace Xceed.Ftp
             End Try
         End Sub
 
-        Private Sub Upload(localPath As String, remotePath As String, append As Boolean)
-            Dim type = If(RepresentationType = RepresentationType.Ascii, FtpDataType.ASCII, FtpDataType.Binary)
+        Private Sub Upload(localPath As String, remotePath As String)
             Using input = File.OpenRead(localPath)
-                Dim output = If(append, m_client.OpenAppend(remotePath, type, False), m_client.OpenWrite(remotePath, type, False))
+                Dim output = m_client.OpenWrite(remotePath, FtpDataType.Binary, False)
                 Dim aborted = False
                 Dim sent As Long = 0
                 Dim watch = Stopwatch.StartNew()
@@ -235,10 +234,15 @@ Namespace Xceed.Ftp
             If m_client Is Nothing Then Throw New FtpException("The client is not logged in.")
         End Sub
 
-        ''' <summary>Runs one operation in the Busy state and turns library errors into FtpException.</summary>
+        ''' <summary>
+        ''' Runs one operation in the Busy state and turns library errors into FtpException. After a
+        ''' failure that is not the server's reply, the state goes back to None if the control
+        ''' connection is lost.
+        ''' </summary>
         Private Sub Run(what As String, action As Action)
             If m_state <> FtpClientState.Connected Then Throw New FtpException(what & ": the client is not connected or is busy.")
             m_state = FtpClientState.Busy
+            Dim lost = False
             Try
                 action()
             Catch ex As FtpException
@@ -246,12 +250,31 @@ Namespace Xceed.Ftp
             Catch ex As FluentFTP.Exceptions.FtpCommandException
                 Throw New FtpException(what & " failed.", New FtpReplyException(ex.Message, ex))
             Catch ex As Exception
+                lost = Not ControlConnectionOpen()
                 Throw New FtpException(what & " failed: " & ex.Message, ex)
             Finally
                 Interlocked.Exchange(m_abort, 0)
                 m_state = FtpClientState.Connected
+                If lost Then
+                    m_client.Config.DisconnectWithQuit = False ' no server to answer QUIT
+                    m_client.Dispose()
+                    m_client = Nothing
+                    m_state = FtpClientState.None
+                End If
             End Try
         End Sub
+
+        ''' <summary>
+        ''' Whether FluentFTP's control connection is still open at both ends. FluentFTP itself only
+        ''' notices a server that has closed it when its next command times out.
+        ''' </summary>
+        Private Function ControlConnectionOpen() As Boolean
+            If Not m_client.IsConnected Then Return False
+            Dim local = m_client.SocketLocalEndPoint
+            Dim remote = m_client.SocketRemoteEndPoint
+            Return IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpConnections().Any(
+                Function(c) c.State = TcpState.Established AndAlso c.LocalEndPoint.Equals(local) AndAlso c.RemoteEndPoint.Equals(remote))
+        End Function
 
         Private Shared Function ReplyError(what As String, reply As FtpReply) As FtpException
             Return New FtpException(what & " failed.", New FtpReplyException(reply.Code & " " & reply.Message))

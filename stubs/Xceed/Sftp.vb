@@ -19,16 +19,6 @@ Namespace Xceed.SSH.Core
 
 End Namespace
 
-Namespace Xceed.Sftp
-
-    ''' <summary>GALLETO imports this namespace of the original component without using its types; this keeps it in existence.</summary>
-    Public NotInheritable Class NamespaceAnchor
-        Private Sub New()
-        End Sub
-    End Class
-
-End Namespace
-
 Namespace Xceed.SSH.Client
 
     ''' <summary>The same refusal as Xceed.Ftp.Licenser: every key is refused.</summary>
@@ -45,19 +35,29 @@ Namespace Xceed.SSH.Client
         Private m_port As Integer
         Private m_sftp As SftpClient
         Private m_home As String
+        Private m_state As SSHConnectionManager.States = SSHConnectionManager.States.Idle
 
         Public Property TimeoutSeconds As Integer = 120
-        Public ReadOnly Property State As SSHConnectionManager.States = SSHConnectionManager.States.Idle
+
+        ''' <summary>Idle also once SSH.NET's connection is lost.</summary>
+        Public ReadOnly Property State As SSHConnectionManager.States
+            Get
+                If m_sftp IsNot Nothing AndAlso Not m_sftp.IsConnected Then Return SSHConnectionManager.States.Idle
+                Return m_state
+            End Get
+        End Property
 
         Public Sub Connect(host As String, port As Integer)
-            If _State <> SSHConnectionManager.States.Idle Then Throw New InvalidOperationException("The client is already connected.")
+            If State <> SSHConnectionManager.States.Idle Then Throw New InvalidOperationException("The client is already connected.")
+            If m_sftp IsNot Nothing Then m_sftp.Dispose() ' a lost connection
+            m_sftp = Nothing
             m_host = host
             m_port = port
-            _State = SSHConnectionManager.States.Connected
+            m_state = SSHConnectionManager.States.Connected
         End Sub
 
         Public Sub Authenticate(user As String, password As String)
-            If _State <> SSHConnectionManager.States.Connected OrElse m_sftp IsNot Nothing Then
+            If m_state <> SSHConnectionManager.States.Connected OrElse m_sftp IsNot Nothing Then
                 Throw New InvalidOperationException("Authenticate must come once, after Connect.")
             End If
             Dim client As New SftpClient(m_host, m_port, user, password)
@@ -74,7 +74,7 @@ Namespace Xceed.SSH.Client
         End Sub
 
         Public Sub Disconnect()
-            _State = SSHConnectionManager.States.Idle
+            m_state = SSHConnectionManager.States.Idle
             Dim client = m_sftp
             m_sftp = Nothing
             If client Is Nothing Then Return
@@ -104,21 +104,15 @@ Namespace Xceed.SSH.Client
         Implements IDisposable
 
         Private ReadOnly m_client As SSHClient
-        Private m_timeout As Integer
         Private m_open As Boolean = True
 
         Public Sub New(client As SSHClient)
             m_client = client
-            m_timeout = CInt(client.Sftp.OperationTimeout.TotalSeconds)
         End Sub
 
         ''' <summary>Seconds.</summary>
-        Public Property Timeout As Integer
-            Get
-                Return m_timeout
-            End Get
+        Public WriteOnly Property Timeout As Integer
             Set(value As Integer)
-                m_timeout = value
                 Sftp.OperationTimeout = TimeSpan.FromSeconds(value)
             End Set
         End Property
@@ -200,10 +194,6 @@ Namespace Xceed.SSH.Client
         Public Overrides Sub Delete()
             m_session.Sftp.DeleteFile(m_fullPath)
         End Sub
-
-        Friend Overrides Function OpenRead() As Stream
-            Return m_session.Sftp.OpenRead(m_fullPath)
-        End Function
 
         ''' <summary>
         ''' Uploads source. SSH.NET reports progress on pool threads, possibly late and out of
