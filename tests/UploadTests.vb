@@ -42,6 +42,19 @@ Public Class UploadTests
         Next
     End Sub
 
+    ''' <summary>A large file of zeros that takes no disk space.</summary>
+    Private Sub WriteSparse(name As String, megabytes As Long)
+        Dim local As String = Path.Combine(SiteDir, name)
+        Directory.CreateDirectory(Path.GetDirectoryName(local))
+        Using stream As New FileStream(local, FileMode.Create)
+            stream.SetLength(megabytes * 1024 * 1024)
+        End Using
+    End Sub
+
+    Private Shared Function CompletionMessage(files As Integer) As String
+        Return strings.ResourceManager.GetString("uploadSiteDone") & vbCrLf & strings.ResourceManager.GetString("SiteUploadNbFiles") & " " & files
+    End Function
+
     ''' <summary>Relative paths and contents of every file and folder below a folder.</summary>
     Private Shared Function Tree(root As String) As String
         Return String.Join(";", Directory.GetFileSystemEntries(root, "*", SearchOption.AllDirectories).OrderBy(Function(p) p, StringComparer.Ordinal).Select(
@@ -110,7 +123,7 @@ Public Class UploadTests
         OnForm(Of FormMain2)(Sub(f) f.ButQuit.PerformClick(), Function(f) f.ButQuit.Enabled)
         UploadSite()
         Assert.That(logged, [Is].EqualTo("locked.txt"))
-        Assert.That(Messages, [Is].EqualTo({strings.ErrorReportedMessaage, strings.ResourceManager.GetString("uploadSiteDone") & vbCrLf & strings.ResourceManager.GetString("SiteUploadNbFiles") & " 1"}))
+        Assert.That(Messages, [Is].EqualTo({strings.ErrorReportedMessaage, CompletionMessage(1)}))
         Assert.That(File.ReadAllText(LMWebCreatorKernelRes11.ApiClient.ReportFile), Does.Contain("locked.txt").And.Contain("SN-UPLOAD"))
         Assert.That(Tree(Remote), [Is].EqualTo(Tree(SiteDir)))
     End Sub
@@ -140,9 +153,7 @@ Public Class UploadTests
 
     <Test>
     Public Sub AbortStopsBeforeTheNextFile()
-        Using big As New FileStream(Path.Combine(SiteDir, "big.bin"), FileMode.Create)
-            big.SetLength(1024L * 1024 * 1024)
-        End Using
+        WriteSparse("big.bin", 1024)
         WriteSite("later/small.txt")
         SaveConnections("loopback", m_remote, TestServer("loopback", AuthenticationType.NONE, m_remote))
         OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
@@ -157,10 +168,8 @@ Public Class UploadTests
 
     <Test>
     Public Sub AbortingTheLastFileOverSftpEndsWithoutTheCompletionMessage()
-        WriteSite("first.txt", "last/big.bin")
-        Using big As New FileStream(Path.Combine(SiteDir, "last", "big.bin"), FileMode.Open)
-            big.SetLength(300L * 1024 * 1024)
-        End Using
+        WriteSite("first.txt")
+        WriteSparse("last/big.bin", 300)
         SaveConnections("loopback", m_remote, TestServer("loopback", AuthenticationType.SFTP, m_remote))
         OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
         OnForm(Of FormMain2)(Sub(f) f.Controls.OfType(Of UCProgress).Single().butAbort.PerformClick(), Function(f) f.Controls.OfType(Of UCProgress).Single().lblFilename.Text.EndsWith("big.bin"))
@@ -174,11 +183,8 @@ Public Class UploadTests
     <TestCase(AuthenticationType.NONE, "vsftpd-")>
     <TestCase(AuthenticationType.SFTP, "sshd")>
     Public Sub ALostConnectionStopsTheUploadAndTheNextUploadConnectsAgain(auth As AuthenticationType, listener As String)
-        WriteSite("big.bin", "later/small.txt")
-        Dim big As String = Path.Combine(SiteDir, "big.bin")
-        Using stream As New FileStream(big, FileMode.Open)
-            stream.SetLength(2048L * 1024 * 1024)
-        End Using
+        WriteSite("later/small.txt")
+        WriteSparse("big.bin", 2048)
         If auth = AuthenticationType.NONE Then listener &= Environment.GetEnvironmentVariable("GALLETO_TEST_FTP_PORT")
         Dim pidFile As String = Path.Combine(Environment.GetEnvironmentVariable("GALLETO_TEST_SERVERS"), listener & ".pid")
         Dim sentBefore As Boolean = True
@@ -189,7 +195,7 @@ Public Class UploadTests
         Answer()
         OnForm(Of FormMain2)(Sub(f)
                                  sentBefore = File.Exists(Path.Combine(Remote, "later", "small.txt"))
-                                 File.Delete(big)
+                                 File.Delete(Path.Combine(SiteDir, "big.bin"))
                                  If Directory.Exists(Path.Combine(Remote, "later")) Then Directory.Delete(Path.Combine(Remote, "later"), True)
                                  f.ButUpload.PerformClick()
                              End Sub, Function(f) f.ButQuit.Enabled)
@@ -197,7 +203,7 @@ Public Class UploadTests
         OnForm(Of FormMain2)(Sub(f) f.ButQuit.PerformClick(), Function(f) f.ButQuit.Enabled)
         UploadSite()
         Assert.That(sentBefore, [Is].False)
-        Assert.That(Messages, [Is].EqualTo({strings.ConnectionLost, strings.ResourceManager.GetString("uploadSiteDone") & vbCrLf & strings.ResourceManager.GetString("SiteUploadNbFiles") & " 1"}))
+        Assert.That(Messages, [Is].EqualTo({strings.ConnectionLost, CompletionMessage(1)}))
         Assert.That(File.ReadAllText(Path.Combine(Remote, "later", "small.txt")), [Is].EqualTo("content of later/small.txt"))
     End Sub
 
