@@ -101,7 +101,7 @@ Public Class GalleToClient
             Return False
         End If
 
-        If (m_sshClient.State = SSHConnectionManager.States.Connected) Then
+        If (m_sshClient.State = SSHConnectionManager.States.Connected) Or (m_sftpSession IsNot Nothing) Then
             Try
                 CloseSFtp()
             Catch ex As FtpException

@@ -179,7 +179,7 @@ Public Class UploadTests
         Assert.That(Messages.Single(), [Is].EqualTo(strings.AbortConfirm))
     End Sub
 
-    ''' <summary>The server's sessions are killed while the first file is sent; its listener stays.</summary>
+    ''' <summary>The server's sessions are killed while the first file is sent; its listener stays. The next Upload uses the other protocol.</summary>
     <TestCase(AuthenticationType.NONE, "vsftpd-")>
     <TestCase(AuthenticationType.SFTP, "sshd")>
     Public Sub ALostConnectionStopsTheUploadAndTheNextUploadConnectsAgain(auth As AuthenticationType, listener As String)
@@ -188,7 +188,8 @@ Public Class UploadTests
         If auth = AuthenticationType.NONE Then listener &= Environment.GetEnvironmentVariable("GALLETO_TEST_FTP_PORT")
         Dim pidFile As String = Path.Combine(Environment.GetEnvironmentVariable("GALLETO_TEST_SERVERS"), listener & ".pid")
         Dim sentBefore As Boolean = True
-        SaveConnections("loopback", m_remote, TestServer("loopback", auth, m_remote))
+        Dim other As AuthenticationType = If(auth = AuthenticationType.SFTP, AuthenticationType.NONE, AuthenticationType.SFTP)
+        SaveConnections("loopback", m_remote, TestServer("loopback", auth, m_remote), TestServer("other", other, m_remote))
         OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
         OnForm(Of FormMain2)(Sub(f) Shell("k() { local c; for c in $(pgrep -P $1); do k $c; kill -9 $c; done; }; k $(cat " & pidFile & ")"),
                              Function(f) File.Exists(Path.Combine(Remote, "big.bin")) AndAlso New FileInfo(Path.Combine(Remote, "big.bin")).Length > 0)
@@ -197,6 +198,7 @@ Public Class UploadTests
                                  sentBefore = File.Exists(Path.Combine(Remote, "later", "small.txt"))
                                  File.Delete(Path.Combine(SiteDir, "big.bin"))
                                  If Directory.Exists(Path.Combine(Remote, "later")) Then Directory.Delete(Path.Combine(Remote, "later"), True)
+                                 f.ComboBox1.SelectedIndex = f.ComboBox1.FindStringExact("other")
                                  f.ButUpload.PerformClick()
                              End Sub, Function(f) f.ButQuit.Enabled)
         Answer()
