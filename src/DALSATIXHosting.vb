@@ -44,8 +44,10 @@ Public Class DALSATIXHosting
             connectionKey.SetValue("defaultFolder", srv.defaultFolder)
             connectionKey.SetValue("type", CInt(srv.type))
             connectionKey.SetValue("creationDate", srv.creationDate.ToString("yyyy-MM-dd"))
+            connectionKey.Close()
             i += 1
         Next
+        serversKey.Close()
 
         ' The file name is appended to ScnPath with no separator added.
         Dim Path As String = CType(LMWebCreatorCommon.Context.AppCtx.Kernel, LMHypKernelWrp11.ILMKernel).ScnPath & "galleto.ini"
@@ -107,9 +109,11 @@ Public Class DALSATIXHosting
             If (dataParts.Count = 3) And (dataParts(0) <> "0001") Then
                 srv.creationDate = New Date(CInt(dataParts(0)), CInt(dataParts(1)), CInt(dataParts(2)))
             End If
+            connectionKey.Close()
 
             m_servers.Add(srv)
         Next
+        serversKey.Close()
 
         Dim Path As String = CType(LMWebCreatorCommon.Context.AppCtx.Kernel, LMHypKernelWrp11.ILMKernel).ScnPath & "galleto.ini"
         Dim Buffer As String = Space(250)
@@ -162,7 +166,7 @@ Public Class DALSATIXHosting
             srv.displayName = GetSetting("DALSATIX FTP Site Manager", "Connections\Connection" & i, "EntryName", "")
             srv.domain = ""
             srv.host = GetSetting("DALSATIX FTP Site Manager", "Connections\Connection" & i, "HostName", "")
-            srv.port = CInt(GetSetting("DALSATIX FTP Site Manager", "Connections\Connection" & i, "Port", ""))
+            srv.port = CInt(GetSetting("DALSATIX FTP Site Manager", "Connections\Connection" & i, "Port", "21"))
             srv.username = GetSetting("DALSATIX FTP Site Manager", "Connections\Connection" & i, "Username", "")
             ' Site manager passwords use a different second argument from the one used for this
             ' class's own registry entries.

@@ -332,6 +332,7 @@ Partial Public Class FormConnection
         ' With nothing to import, the list dialog is never shown.
         If form.ListView1.Items.Count = 0 Then
             MsgBox(m_resman.GetString("RES_NOIMPORTS"))
+            form.Dispose()
             Exit Sub
         End If
 
@@ -343,5 +344,6 @@ Partial Public Class FormConnection
             m_server = CType(form.ListView1.SelectedItems(0).Tag, DALSATIXHostingServer)
             FillControls()
         End If
+        form.Dispose()
     End Sub
 End Class

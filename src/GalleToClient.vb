@@ -148,11 +148,11 @@ Public Class GalleToClient
 
                 Case AuthenticationType.SSL_EXPLICIT
                     m_ftpClient.Connect(finalHost, server.port)
-                    m_ftpClient.Authenticate(AuthenticationMethod.SSL3, VerificationFlags.None, Nothing)
+                    m_ftpClient.Authenticate(AuthenticationMethod.TLS1, VerificationFlags.None, Nothing)
                     m_ftpClient.Login(server.username, server.password)
 
                 Case AuthenticationType.SSL_IMPLICIT
-                    m_ftpClient.Connect(finalHost, server.port, AuthenticationMethod.SSL3, VerificationFlags.None, Nothing)
+                    m_ftpClient.Connect(finalHost, server.port, AuthenticationMethod.TLS1, VerificationFlags.None, Nothing)
                     m_ftpClient.Login(server.username, server.password)
 
                 Case AuthenticationType.SFTP

@@ -104,6 +104,7 @@ Public Class LMUploader
         WritePrivateProfileString("Filter", "Time", filtertime, iniFile)
 
         _formFTP.m_hosting.Save()
+        _formFTP.Dispose()
     End Function
 
 End Class

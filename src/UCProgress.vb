@@ -84,7 +84,10 @@ Public Class UCProgress
 		Dim sf As New StringFormat(StringFormatFlags.NoWrap)
 		sf.Trimming = StringTrimming.EllipsisPath
 		'print it
-		e.Graphics.DrawString(lblFilename.Text, lblFilename.Font, New SolidBrush(lblFilename.ForeColor), New RectangleF(lblFilename.Left, lblFilename.Top, lblFilename.Width, lblFilename.Height), sf)
+		Dim brush As New SolidBrush(lblFilename.ForeColor)
+		e.Graphics.DrawString(lblFilename.Text, lblFilename.Font, brush, New RectangleF(lblFilename.Left, lblFilename.Top, lblFilename.Width, lblFilename.Height), sf)
+		brush.Dispose()
+		sf.Dispose()
 
 	End Sub
 End Class

@@ -213,7 +213,7 @@ Public Class ConnectionTests
         SaveSetting("DALSATIX FTP Site Manager", "Connections", "count", "1")
         SaveSetting("DALSATIX FTP Site Manager", "Connections\Connection1", "EntryName", "Manager entry")
         SaveSetting("DALSATIX FTP Site Manager", "Connections\Connection1", "HostName", "ftp.manager.org")
-        SaveSetting("DALSATIX FTP Site Manager", "Connections\Connection1", "Port", "21")
+        ' The manager entry stores no port, so the default 21 applies.
         SaveSetting("DALSATIX FTP Site Manager", "Connections\Connection1", "Username", "mgr")
         SaveSetting("DALSATIX FTP Site Manager", "Connections\Connection1", "Password", New Crypto(0).Encrypt("mgrpw", "DalsaTix.GalleTo.Globals"))
         SaveSetting("DALSATIX FTP Site Manager", "Connections\Connection1", "RemoteDir", "/htdocs")

@@ -24,10 +24,9 @@ Namespace Xceed.Ftp
         Binary
     End Enum
 
-    ''' <summary>Both map to the protocols the runtime negotiates by default (SSL 3 is obsolete).</summary>
+    ''' <summary>Maps to the TLS versions the runtime negotiates by default.</summary>
     Public Enum AuthenticationMethod
         TLS1
-        SSL3
     End Enum
 
     Public Enum VerificationFlags
