@@ -237,7 +237,7 @@ Partial Public Class FormConnection
     End Sub
 
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles butBuyNow.Click
+    Private Sub butBuyNow_Click(sender As System.Object, e As System.EventArgs) Handles butBuyNow.Click
 
         System.Diagnostics.Process.Start(links.BuyWebsolution)
     End Sub
@@ -291,7 +291,7 @@ Partial Public Class FormConnection
         End Select
     End Sub
 
-    Private Async Sub Button2_Click_1(sender As System.Object, e As System.EventArgs) Handles ButtonRefresh.Click
+    Private Async Sub ButtonRefresh_Click(sender As System.Object, e As System.EventArgs) Handles ButtonRefresh.Click
 
 
         'Fetch WebSolutions
@@ -323,7 +323,7 @@ Partial Public Class FormConnection
         End If
     End Sub
 
-    Private Async Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles butImport.Click
+    Private Async Sub butImport_Click(sender As System.Object, e As System.EventArgs) Handles butImport.Click
 
         Dim kernel As LMHypKernelWrp11.CLMKernel = Nothing
         m_proj.GetKernel(kernel)
