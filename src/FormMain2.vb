@@ -164,8 +164,7 @@ Partial Public Class FormMain2
         ' texts are formatted the same way there.
         m_cultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
 
-        Dim f As FormMain2 = Me
-        m_UCProgress = New UCProgress(f)
+        m_UCProgress = New UCProgress(Me)
         m_UCProgress.Location = New System.Drawing.Point(0, 0)
         m_UCProgress.Hide()
         Me.Controls.Add(m_UCProgress)

@@ -19,7 +19,7 @@ Public Class FormTransferLog
     Dim objPrj As ILMProject
     Dim objKernel As Object
 
-    objPrj = CType(m_frmmain.m_hosting.m_proj, ILMProject)
+    objPrj = m_frmmain.m_hosting.m_proj
     Call objPrj.GetKernel(objKernel)
 
     If Context.CoreCtx.IsMobile Then
@@ -120,7 +120,7 @@ Public Class FormTransferLog
     ' travasa su variabili private dei componenti utilizzati
     Dim objKernel As Object
     Dim objPrj As ILMProject
-    objPrj = CType(m_frmmain.m_hosting.m_proj, ILMProject)
+    objPrj = m_frmmain.m_hosting.m_proj
     objPrj.GetKernel(objKernel)
 
     kernel = CType(objKernel, CLMKernel)

@@ -133,7 +133,7 @@ Public Class GalleToClient
 
         Try
             Select Case server.authType
-                Case AuthenticationType.NONE:
+                Case AuthenticationType.NONE
                     m_ftpClient.Connect(finalHost, server.port)
                     m_ftpClient.Login(server.username, server.password)
 
