@@ -179,7 +179,7 @@ Public Class UploadTests
         Assert.That(Messages.Single(), [Is].EqualTo(strings.AbortConfirm))
     End Sub
 
-    ''' <summary>The server's sessions are killed while the first file is sent; its listener stays. The next Upload uses the other protocol.</summary>
+    ''' <summary>The server's sessions are killed while the first file is sent, each half a second after its children; its listener stays. The next Upload uses the other protocol.</summary>
     <TestCase(AuthenticationType.NONE, "vsftpd-")>
     <TestCase(AuthenticationType.SFTP, "sshd")>
     Public Sub ALostConnectionStopsTheUploadAndTheNextUploadConnectsAgain(auth As AuthenticationType, listener As String)
@@ -191,7 +191,7 @@ Public Class UploadTests
         Dim other As AuthenticationType = If(auth = AuthenticationType.SFTP, AuthenticationType.NONE, AuthenticationType.SFTP)
         SaveConnections("loopback", m_remote, TestServer("loopback", auth, m_remote), TestServer("other", other, m_remote))
         OnForm(Of FormMain2)(Sub(f) f.ButUpload.PerformClick(), Function(f) f.ComboBox1.Items.Count > 0)
-        OnForm(Of FormMain2)(Sub(f) Shell("k() { local c; for c in $(pgrep -P $1); do k $c; kill -9 $c; done; }; k $(cat " & pidFile & ")"),
+        OnForm(Of FormMain2)(Sub(f) Shell("for c in $(pgrep -P $(cat " & pidFile & ")); do kill -STOP $c; for g in $(pgrep -P $c); do kill -9 $g; done; sleep 0.5; kill -9 $c; done"),
                              Function(f) File.Exists(Path.Combine(Remote, "big.bin")) AndAlso New FileInfo(Path.Combine(Remote, "big.bin")).Length > 0)
         Answer()
         OnForm(Of FormMain2)(Sub(f)

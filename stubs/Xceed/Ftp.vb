@@ -265,14 +265,20 @@ Namespace Xceed.Ftp
 
         ''' <summary>
         ''' Whether FluentFTP's control connection is still open at both ends. FluentFTP itself only
-        ''' notices a server that has closed it when its next command times out.
+        ''' notices a server that has closed it when its next command times out. A server that has
+        ''' gone may close its end a moment after the failure, so the check watches for a second.
         ''' </summary>
         Private Function ControlConnectionOpen() As Boolean
             If Not m_client.IsConnected Then Return False
             Dim local = m_client.SocketLocalEndPoint
             Dim remote = m_client.SocketRemoteEndPoint
-            Return IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpConnections().Any(
-                Function(c) c.State = TcpState.Established AndAlso c.LocalEndPoint.Equals(local) AndAlso c.RemoteEndPoint.Equals(remote))
+            Dim watch = Stopwatch.StartNew()
+            Do
+                If Not IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpConnections().Any(
+                    Function(c) c.State = TcpState.Established AndAlso c.LocalEndPoint.Equals(local) AndAlso c.RemoteEndPoint.Equals(remote)) Then Return False
+                Thread.Sleep(50)
+            Loop While watch.ElapsedMilliseconds < 1000
+            Return True
         End Function
 
         Private Shared Function ReplyError(what As String, reply As FtpReply) As FtpException
